@@ -45,14 +45,14 @@ Module modPathFileControl
             Dim j As Integer
             FP_GetDispPathName = strPathName
             ' Middle folders are dropped one at a time from the left, and the first segment is
-            ' always kept. If nothing fits, the last try (head, "...\", last segment) is returned.
+            ' always kept. If nothing fits, the last try (head, "..." and separator, last segment) is returned.
             ' A path with no separator comes back unchanged.
             For i = 1 To strPoses.GetUpperBound(0)
                 strDispPathName2 = strPoses(i)
                 For j = i + 1 To strPoses.GetUpperBound(0)
                     strDispPathName2 &= g_cnsYen & strPoses(j)
                 Next j
-                FP_GetDispPathName = strDispPathName1 & "...\" & strDispPathName2
+                FP_GetDispPathName = strDispPathName1 & "..." & g_cnsYen & strDispPathName2
                 If FP_GetByteLength(FP_GetDispPathName) <= intDispPathNameSize Then
                     Exit For
                 End If
@@ -122,6 +122,7 @@ Module modPathFileControl
         strText = New String("a"c, 5000)
         FP_GetLengthShowable = 0
         With objTextBox
+            .CreateControl()
             intWidth = .Width
             .Text = strText
             ' The test string is far longer than any box is wide. The count is the first index
