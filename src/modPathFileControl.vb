@@ -86,10 +86,10 @@ Module modPathFileControl
            strHead.StartsWith("HTTPS://") = True OrElse
            strHead.StartsWith("FTP://") = True OrElse
            strHead.StartsWith("FTPS://") = True Then
-            Dim lngPos As Integer
-            lngPos = InStrRev(strFileName, "/")
-            If lngPos >= 1 Then
-                Return strFileName.Substring(lngPos)
+            Dim intPos As Integer
+            intPos = InStrRev(strFileName, "/")
+            If intPos >= 1 Then
+                Return strFileName.Substring(intPos)
             Else
                 Return strFileName
             End If
