@@ -144,8 +144,8 @@ Module modPathFileControl
         Dim intWidth As Integer = objDGV.Columns(0).Width - 6
         Dim objFont As Font = objDGV.Columns(0).DefaultCellStyle.Font
         Dim objTextBox As New TextBox With {.Font = objFont, .Width = intWidth}
-        Dim intLenght As Integer = FP_GetLengthShowable(objTextBox)
+        Dim intLength As Integer = FP_GetLengthShowable(objTextBox)
         objTextBox.Dispose()
-        Return intLenght
+        Return intLength
     End Function
 End Module
